@@ -1987,33 +1987,33 @@ Partial Friend Class Form1
             ' Grid step by span: 0.25 G up to 2, 0.5 up to 4, 1 below 16, 2 below 32, 4 below 100,
             ' 20 up to 200, and otherwise 50; the 8 G range (span 16) draws lines every 2 G.
             For i = TLimDw To TLimUp Step 0.25
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
         ElseIf TLimUp - TLimDw <= 4 Then
             For i = TLimDw To TLimUp Step 0.5
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
         ElseIf TLimUp - TLimDw < 16 Then
             For i = TLimDw To TLimUp Step 1
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
         ElseIf TLimUp - TLimDw < 32 Then
             For i = TLimDw To TLimUp Step 2
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
         ElseIf TLimUp - TLimDw < 100 Then
             For i = TLimDw To TLimUp Step 4
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
 
         ElseIf TLimUp - TLimDw <= 200 Then
             For i = TLimDw To TLimUp Step 20
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
 
         Else
             For i = TLimDw To TLimUp Step 50
-                GS.DrawLine(Pens.Gray, 0, (i - TLimDw) * Xa, PictureBox1.Width, (i - TLimDw) * Xa)
+                GS.DrawLine(Pens.Gray, 0, CSng((i - TLimDw) * Xa), PictureBox1.Width, CSng((i - TLimDw) * Xa))
             Next
 
         End If
@@ -2038,9 +2038,9 @@ Partial Friend Class Form1
                     ElseIf AccDataBase(j, i) = 9999.9 Then
                         'グラフを書く
                         GS.DrawLine(LinePen(4), _
-                                    (i - lmin) * Ya, _
+                                    CSng((i - lmin) * Ya), _
                                     1000, _
-                                    (i - lmin) * Ya, 0)
+                                    CSng((i - lmin) * Ya), 0)
 
                         ' A marker draws a vertical yellow line, and the index then jumps past the
                         ' next sample so that no segment is drawn from the marker value.
@@ -2048,10 +2048,10 @@ Partial Friend Class Form1
                     Else
                         'グラフを書く
                         GS.DrawLine(LinePen(j + 1), _
-                                    ((i - lmin - 1) * Ya), _
-                                    (TLimUp - AccDataBase(j, i - 1)) * Xa, _
-                                    (i - lmin) * Ya, _
-                                    (TLimUp - AccDataBase(j, i)) * Xa)
+                                    CSng((i - lmin - 1) * Ya), _
+                                    CSng((TLimUp - AccDataBase(j, i - 1)) * Xa), _
+                                    CSng((i - lmin) * Ya), _
+                                    CSng((TLimUp - AccDataBase(j, i)) * Xa))
                     End If
 
 

@@ -58,6 +58,17 @@ Partial Friend NotInheritable Class MySettings
         End Get
     End Property
 
+    ''' <summary>
+    ''' Reads every setting before writing, because Mono's provider stores a setting that was not
+    ''' read yet as an empty value instead of its default.
+    ''' </summary>
+    Public Overrides Sub Save()
+        For Each setting As Global.System.Configuration.SettingsProperty In Me.Properties
+            Dim value As Object = Me(setting.Name)
+        Next
+        MyBase.Save()
+    End Sub
+
     <Global.System.Configuration.UserScopedSettingAttribute(), _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.Configuration.DefaultSettingValueAttribute("")> _
@@ -191,3 +202,19 @@ Partial Friend NotInheritable Class MySettings
         End Set
     End Property
 End Class
+
+Namespace My
+
+    ''' <summary>
+    ''' Gives the shared MySettings instance the name My.Settings.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.AccStick.MySettings
+            Get
+                Return Global.AccStick.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
