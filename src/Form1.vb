@@ -1597,7 +1597,7 @@ Partial Friend Class Form1
         Err.Number = 0
         ' Opened in Append mode; because the name includes seconds, this normally creates a new
         ' file.
-        FileOpen(freename, logfolder & "\" & logfilename, OpenMode.Append)
+        FileOpen(freename, Path.Combine(logfolder, logfilename), OpenMode.Append)
         Debug.Print(logfolder & "\" & logfilename)
 
         If Err.Number <> 0 Then
