@@ -1540,15 +1540,15 @@ Partial Friend Class Form1
 
 
                     ' A single-frame download ends when RCount reaches the sample count; with
-                    ' several frames, the frame ends once the in-frame index j*16+k reaches the
-                    ' count.
+                    ' several frames, the frame ends at the in-frame index j*16+k of its last
+                    ' sample.
                     If frame_count = 1 And RCount = measure_count Then
                         Debug.Print("#100")
                         Text7.Text = RCount
                         Exit For
-                    ElseIf ((j * 16) + k) >= measure_count Then
+                    ElseIf ((j * 16) + k) >= measure_count - 1 Then
                         Debug.Print("#200 " & j & " " & k)
-                        Text7.Text = RCount - frame_count
+                        Text7.Text = RCount
                         Exit For
                     End If
                     Text7.Text = RCount
@@ -1557,7 +1557,7 @@ Partial Friend Class Form1
 
                 Text7.Refresh()
 
-                ' The same test is repeated to leave the block loop, using the k value left by
+                ' A like test leaves the block loop, using the k value left by
                 ' Exit For or by the end of the loop.
                 If frame_count = 1 And RCount = measure_count Then
                     Exit For
@@ -1691,7 +1691,7 @@ Partial Friend Class Form1
         count2 = 1
         copy_start_time = AccStDT(0)
 
-        For j = 0 To RCount - 1
+        For j = 0 To DCount - 1
 
             ' Whole seconds since the frame start, truncated from buffer index times interval; at
             ' 1.25 ms, index 2000 gives 2.5 s, written as 2 s.
