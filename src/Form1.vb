@@ -1693,9 +1693,9 @@ Partial Friend Class Form1
 
         For j = 0 To DCount - 1
 
-            ' Whole seconds since the frame start, truncated from buffer index times interval; at
-            ' 1.25 ms, index 2000 gives 2.5 s, written as 2 s.
-            elapsed_sec = Int(j * Val(Text_LogMeasureInterval.Text) * 0.001)
+            ' Whole seconds since the frame start, truncated from the sample's index in its frame
+            ' times interval; at 1.25 ms, index 2000 gives 2.5 s, written as 2 s.
+            elapsed_sec = Int((count2 - 1) * Val(Text_LogMeasureInterval.Text) * 0.001)
 
             ' A marker writes blank rows, switches to the next frame's start time and restarts the
             ' sample numbering.

@@ -69,17 +69,22 @@ Public Class JobTests
 
     <Test>
     Public Sub ParameterSetup_GivesTheRecordingItsParameters()
-        Setup("8", "1.25", "100")
+        Setup("8", "10", "100")
         Assert.That(Form.Text5.Text, [Is].EqualTo("Parameter configure completed"))
-        Record(300)
+        Record(2500)
 
         Dim lines() As String = Download()
         Assert.That(lines, Has.Member("""Acc（G）"",""8"","))
-        Assert.That(lines, Has.Member("""Sampling（ms）"",""1.25"","))
-        Dim frames() As Integer = Samples(lines).GroupBy(Function(row) row(0)).Select(Function(frame) frame.Count()).ToArray()
-        Assert.That(frames.Length, [Is].EqualTo(CInt(Form.Text_Frames.Text)).And.GreaterThan(1))
-        Assert.That(frames.Take(frames.Length - 1), [Is].All.EqualTo(100))
-        Assert.That(frames.Last(), [Is].EqualTo(CInt(Form.Text_LogMeasureCount.Text)))
+        Assert.That(lines, Has.Member("""Sampling（ms）"",""10"","))
+        Dim frames = Samples(lines).GroupBy(Function(row) row(0)).ToArray()
+        Assert.That(frames.Length, [Is].EqualTo(CInt(Form.Text_Frames.Text)).And.GreaterThan(2))
+        Assert.That(frames.Take(frames.Length - 1).Select(Function(frame) frame.Count()), [Is].All.EqualTo(100))
+        Assert.That(frames.Last().Count(), [Is].EqualTo(CInt(Form.Text_LogMeasureCount.Text)))
+        ' Each frame of 100 samples at 10 ms starts 1 s after the one before it.
+        Dim starts() As Date = frames.Select(Function(frame) Date.Parse(frame.First()(2))).ToArray()
+        For n As Integer = 1 To starts.Length - 1
+            Assert.That(starts(n), [Is].EqualTo(starts(0).AddSeconds(n)))
+        Next
     End Sub
 
     <Test>
