@@ -836,13 +836,15 @@ Partial Friend Class Form1
     ''' <summary>
     ''' Sets the graph limits to plus and minus the chosen range, redraws and saves. It then applies
     ''' the same 0.625 ms guard, resets the scroll bar and rebuilds the trigger list with levels 1
-    ''' to min(range, 16).
+    ''' to min(range, 16). When the connection check removes the selected range, nothing is
+    ''' selected and the handler leaves the limits and the saved range as they are.
     ''' </summary>
     Private Sub Combo_ACC_FS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo_ACC_FS.SelectedIndexChanged
 
         Dim RW As Integer
         Dim SR As Integer
 
+        If Combo_ACC_FS.SelectedIndex < 0 Then Exit Sub
         RW = Val(Combo_ACC_FS.Text)
 
         TLimUp = RW
@@ -943,10 +945,12 @@ Partial Friend Class Form1
     End Sub
 
     ''' <summary>
-    ''' The monitor poll period in ms follows this text and is saved with it.
+    ''' The monitor poll period in ms follows this text and is saved with it; a text below 1 ms,
+    ''' such as an emptied box, keeps the last period and the saved value.
     ''' </summary>
     Private Sub Combo8_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo8.TextChanged
 
+        If Val(Combo8.Text) < 1 Then Exit Sub
         Timer2.Interval = Val(Combo8.Text)
         My.Settings.MNT_RATE = Combo8.Text
         My.Settings.Save()
@@ -1027,8 +1031,9 @@ Partial Friend Class Form1
 
         Dim send_command As Object
 
-        ' The poll period is applied again on each press so that the current Combo8 text is used.
-        Timer2.Interval = Val(Combo8.Text)
+        ' The poll period is applied again on each press so that the current Combo8 text is used,
+        ' unless it is below 1 ms.
+        If Val(Combo8.Text) >= 1 Then Timer2.Interval = Val(Combo8.Text)
 
         If MntFlag = False Then
 
@@ -1512,6 +1517,8 @@ Partial Friend Class Form1
                         MsgBox("fail to receive response")
                     End If
 
+                    BTN_DownLoad.Enabled = True
+                    Exit Sub
                 End If
 
                 sensor_res = sensor_res.Replace(vbCr, "").Replace(vbLf, "")

@@ -108,6 +108,8 @@ Public Class JobTests
     Public Sub Monitor_ShowsScaledReadingsUntilTheSecondPress()
         Setup("2", "1.25", "1000")
         Choose(Form.Combo8, "50")
+        ' An emptied poll-rate box keeps the last period.
+        Form.Combo8.Text = ""
         Form.BTN_MNT.PerformClick()
         Pump(300)
         Dim first As String = Form.Text_L_X.Text

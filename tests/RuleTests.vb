@@ -61,7 +61,10 @@ Public Class OldLoggerTests
 
     <Test>
     Public Sub ConnectionCheck_FollowsTheStatusReply()
+        ' The selected 100 G range is one that this logger lacks.
+        Choose(Form.Combo_ACC_FS, "100")
         Form.Button1.PerformClick()
+        Assert.That(Form.Command6.Enabled, [Is].True)
         Assert.That({Field(Form, "ptype"), Field(Form, "product_version_number")}, [Is].EqualTo({0, 259}))
         Assert.That(Form.Combo_Measure_Mode.Items.Count, [Is].EqualTo(2))
         Assert.That(Form.Combo_ACC_FS.Items.Cast(Of Integer)(), [Is].EqualTo({2, 4, 6, 8, 16}))
