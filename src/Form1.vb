@@ -743,7 +743,7 @@ Partial Friend Class Form1
     ''' interval below 1.25 ms), so 0.625 ms is replaced by 1.25. The handler then shows the record
     ''' length in seconds, saves the interval and rebuilds the record-count list.
     ''' </summary>
-    Private Sub Combo4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo_SR.SelectedIndexChanged
+    Private Sub Combo_SR_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo_SR.SelectedIndexChanged
 
         Dim RW As Integer
         Dim SR As Integer
@@ -1027,7 +1027,7 @@ Partial Friend Class Form1
     ''' the other controls and enables Timer2. Stopping sends "RP" without reading a reply, unlocks
     ''' the controls and stops the timer.
     ''' </summary>
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_MNT.Click
+    Private Sub BTN_MNT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_MNT.Click
 
         Dim send_command As Object
 
