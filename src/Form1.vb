@@ -119,7 +119,7 @@ Partial Friend Class Form1
     ''' </summary>
     Private Sub init_com_port_combo()
 
-        Dim i As String
+        Dim port_name As String
         Dim ref_com_port As String = My.Settings.PortName
 
         Dim ref_number As Integer
@@ -128,14 +128,14 @@ Partial Friend Class Form1
         ref_number = 0
         com_port_exist = 0
 
-        For Each i In My.Computer.Ports.SerialPortNames
-            ComboBox1.Items.Add(i)
-            If ref_com_port = i Then
+        For Each port_name In My.Computer.Ports.SerialPortNames
+            ComboBox1.Items.Add(port_name)
+            If ref_com_port = port_name Then
                 ComboBox1.SelectedIndex = ref_number
                 com_port_exist = 1
             End If
             ref_number = ref_number + 1
-        Next i
+        Next port_name
 
         ' Falls back only when at least one port exists and none matched the saved name.
         If ref_number > 0 And com_port_exist = 0 Then
@@ -153,7 +153,7 @@ Partial Friend Class Form1
     Private Sub open_serial_port()
 
 
-        Dim sendData As String = ComboBox1.Text
+        Dim port_name As String = ComboBox1.Text
         Dim baud As Integer = 57600
 
         ' The Try covers the first call, when Com1 is still Nothing.
@@ -164,7 +164,7 @@ Partial Friend Class Form1
         End Try
 
         'シリアルポート選択
-        If sendData = "" Then
+        If port_name = "" Then
             If isJpn Then
                 MsgBox("COMポートが見つかりません")
             Else
@@ -180,14 +180,14 @@ Partial Friend Class Form1
         End If
         ' The settings are saved before the open attempt, so a port that fails to open is still
         ' remembered for the next start.
-        My.Settings.PortName = sendData
+        My.Settings.PortName = port_name
         My.Settings.BaudRate = baud
         My.Settings.Save()
 
 
         Try
             'ポートを開く
-            Com1 = My.Computer.Ports.OpenSerialPort(sendData, baud)
+            Com1 = My.Computer.Ports.OpenSerialPort(port_name, baud)
         Catch ex As Exception
             If isJpn Then
                 MsgBox("COMポートが開けませんでした")
@@ -1182,8 +1182,8 @@ Partial Friend Class Form1
     Private Sub BTN_DownLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_DownLoad.Click
 
 
-        Dim ShinkMtd As New Delegate_down_load(AddressOf down_load)
-        Invoke(ShinkMtd, New Object() {})
+        Dim down_load_method As New Delegate_down_load(AddressOf down_load)
+        Invoke(down_load_method, New Object() {})
 
 
     End Sub
@@ -1484,13 +1484,13 @@ Partial Friend Class Form1
 
 
             Dim currentReadCount As Integer
-            Dim RR As Single
+            Dim RF As Single
 
             ' Same scaling rule as the monitor, taken from this frame's own range.
             If Val(AccDataString(3)) = 16 Then
-                RR = 0.00073#
+                RF = 0.00073#
             Else
-                RR = Val(AccDataString(3)) / 32768
+                RF = Val(AccDataString(3)) / 32768
             End If
 
 
@@ -1532,14 +1532,14 @@ Partial Friend Class Form1
                     ' The result is raw * scale * gain + offset; on the 2 G range, "4000" (16384)
                     ' gives 1.0 G before calibration.
                     If Val(AccDataString(3)) < 100 Then
-                        AccDataBase(0, DCount) = (Convert.ToInt16(AccDatas(k * 4), 16) * RR * gain(0, 0)) + offset(0, 0)
-                        AccDataBase(1, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 1), 16) * RR * gain(0, 1)) + offset(0, 1)
-                        AccDataBase(2, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 2), 16) * RR * gain(0, 2)) + offset(0, 2)
+                        AccDataBase(0, DCount) = (Convert.ToInt16(AccDatas(k * 4), 16) * RF * gain(0, 0)) + offset(0, 0)
+                        AccDataBase(1, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 1), 16) * RF * gain(0, 1)) + offset(0, 1)
+                        AccDataBase(2, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 2), 16) * RF * gain(0, 2)) + offset(0, 2)
                     Else
 
-                        AccDataBase(0, DCount) = (Convert.ToInt16(AccDatas(k * 4), 16) * RR * gain(1, 0)) + offset(1, 0)
-                        AccDataBase(1, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 1), 16) * RR * gain(1, 1)) + offset(1, 1)
-                        AccDataBase(2, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 2), 16) * RR * gain(1, 2)) + offset(1, 2)
+                        AccDataBase(0, DCount) = (Convert.ToInt16(AccDatas(k * 4), 16) * RF * gain(1, 0)) + offset(1, 0)
+                        AccDataBase(1, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 1), 16) * RF * gain(1, 1)) + offset(1, 1)
+                        AccDataBase(2, DCount) = (Convert.ToInt16(AccDatas(k * 4 + 2), 16) * RF * gain(1, 2)) + offset(1, 2)
                     End If
 
                     RCount = RCount + 1
