@@ -1564,7 +1564,7 @@ Partial Friend Class Form1
 
                 Text7.Refresh()
 
-                ' A like test leaves the block loop, using the k value left by
+                ' The same kind of test leaves the block loop, using the k value left by
                 ' Exit For or by the end of the loop.
                 If frame_count = 1 And RCount = measure_count Then
                     Exit For
@@ -1831,8 +1831,7 @@ Partial Friend Class Form1
 
         ' Integer.Parse needs a range to be selected, which means the saved range must be one of
         ' the list entries.
-        Dim rw_int As Integer = Integer.Parse(Combo_ACC_FS.Text)
-        Dim rw As Integer = rw_int
+        Dim rw As Integer = Integer.Parse(Combo_ACC_FS.Text)
         If rw > 16 Then
             rw = 16
         End If
